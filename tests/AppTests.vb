@@ -2,7 +2,7 @@ Imports System.IO
 Imports Xunit
 
 Public Class AppTests
-    Shared ReadOnly Home As String = Directory.CreateTempSubdirectory().FullName, Videos As String = Home & "/Videos", Clip As String = Home & "/clip.mp4"
+    Shared ReadOnly Home As String = Directory.CreateTempSubdirectory().FullName, Videos As String = Home & "/Videos", Clip As String = Home & "/clip"
 
     Shared Sub New()
         Environment.SetEnvironmentVariable("HOME", Home)
@@ -32,7 +32,7 @@ Public Class AppTests
 
     <Fact>
     Sub Play()
-        Dim output = Run("", "再生", Clip, "再生", "")
+        Dim output = Run(Clip, "p", "再生", "p.mp4", "再生", "")
         Assert.Contains($"video/mp4, {Clip.Length} bytes", output)
         Assert.EndsWith("[戻る] [再生]" & vbLf, output)
     End Sub
