@@ -3,8 +3,7 @@ Imports Windows.UI.Xaml.Controls
 
 <Microsoft.VisualBasic.CompilerServices.DesignerGenerated>
 Partial Class MainPage
-    Friend WithEvents backButton, playButton As Button
-    Friend WithEvents MediaElement1 As MediaElement
+    Friend WithEvents backButton, playButton As Button, MediaElement1 As MediaElement
 
     Private Sub InitializeComponent()
         Application.LoadComponent(Me, New Uri("ms-appx:///MainPage.xaml"))

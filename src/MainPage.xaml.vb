@@ -80,15 +80,14 @@ Partial Public NotInheritable Class MainPage
 
 
             Dim file As StorageFile = Await fileOpenPicker.PickSingleFileAsync()
-            ' A cancelled pick leaves file as Nothing, and the empty Catch then ends the handler
-            ' without playing anything.
+            If file Is Nothing Then Return
             Dim stream As IRandomAccessStream = Await file.OpenAsync(FileAccessMode.Read)
 
             MediaElement1.SetSource(stream, file.ContentType)
             MediaElement1.Play()
 
-        Catch
-
+        Catch ex As Exception
+            Call New MessageDialog(ex.Message).ShowAsync()
         End Try
 
     End Sub

@@ -1,4 +1,4 @@
-' A plain stand-in for the Windows Runtime, not on these machines.
+' A plain stand-in for the Windows Runtime.
 Imports System.IO
 
 Namespace Global.Windows.UI.Xaml
@@ -24,6 +24,18 @@ Class Application
         For Each name In XDocument.Load(AppContext.BaseDirectory & resourceLocator.AbsolutePath).Descendants().Attributes("{http://schemas.microsoft.com/winfx/2006/xaml}Name")
             CType(component, Controls.Page).Names(name.Value) = If(name.Parent.Name.LocalName = "Button", New Controls.Button With {.Content = name.Parent.@Content}, New Controls.MediaElement)
         Next
+    End Sub
+End Class
+End Namespace
+
+Namespace Global.Windows.UI.Popups
+Class MessageDialog
+    Public Content As String
+    Sub New(content As String)
+        Me.Content = content
+    End Sub
+    Sub ShowAsync()
+        Console.WriteLine(Content)
     End Sub
 End Class
 End Namespace
@@ -160,7 +172,7 @@ Class FileSavePicker
     Public SuggestedFileName As String
     Async Function PickSaveFileAsync() As Task(Of StorageFile)
         Dim extension = FileTypeChoices.Values(0)(0)
-        Console.WriteLine($"save in {KnownFolders.VideosLibrary.Path}: name ({SuggestedFileName}{extension})")
+        Console.WriteLine($"save: name ({SuggestedFileName}{extension})")
         Dim name = Console.ReadLine()
         If name = "-" Then Return Nothing
         Dim picked = Path.ChangeExtension(Path.Combine(KnownFolders.VideosLibrary.Path, If(name = "", SuggestedFileName, name)), extension)
@@ -173,7 +185,7 @@ Class FileOpenPicker
     Public SuggestedStartLocation As PickerLocationId
     Public ReadOnly FileTypeFilter As New List(Of String)
     Async Function PickSingleFileAsync() As Task(Of StorageFile)
-        Console.WriteLine($"open from {KnownFolders.VideosLibrary.Path}: name ({String.Join(" ", FileTypeFilter)})")
+        Console.WriteLine($"open: name ({String.Join(" ", FileTypeFilter)})")
         Dim picked = Path.Combine(KnownFolders.VideosLibrary.Path, Console.ReadLine() & "")
         Return If(File.Exists(picked) AndAlso FileTypeFilter.Contains(Path.GetExtension(picked)), New StorageFile(picked), Nothing)
     End Function

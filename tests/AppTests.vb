@@ -22,6 +22,8 @@ Public Class AppTests
         Run(Clip, "first")
         Assert.Equal(Clip, File.ReadAllText(Videos & "/first.mp4"))
         Assert.True(Directory.Exists(Videos & "/VideoSample"))
+        Run(Clip, "-")
+        Assert.False(File.Exists(Videos & "/-.mp4"))
     End Sub
 
     <Fact>
@@ -35,11 +37,5 @@ Public Class AppTests
         Dim output = Run(Clip, "p", "再生", "p.mp4", "再生", "")
         Assert.Contains($"video/mp4, {Clip.Length} bytes", output)
         Assert.EndsWith("[戻る] [再生]" & vbLf, output)
-    End Sub
-
-    <Fact>
-    Sub CancelledSave()
-        Run(Clip, "-")
-        Assert.False(File.Exists(Videos & "/-.mp4"))
     End Sub
 End Class
